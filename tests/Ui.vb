@@ -7,6 +7,7 @@ Imports System.Reflection
 Module Ui
 
     Private ReadOnly lstFailures As New List(Of Exception)
+    Private ReadOnly lstWatchers As New List(Of Timer)
 
     ''' <summary>Pumps window messages until blnDone holds; fails after intSeconds.</summary>
     Sub Pump(blnDone As Func(Of Boolean), Optional intSeconds As Integer = 60)
@@ -64,6 +65,7 @@ Module Ui
     Private Sub WhenShown(blnWanted As Func(Of Form, Boolean), act As Action(Of Form))
         Dim tmrWatch As New Timer With {.Interval = 50}
         Dim dtmGiveUp As Date = Date.Now.AddSeconds(90)
+        lstWatchers.Add(tmrWatch)
         AddHandler tmrWatch.Tick,
             Sub()
                 Dim frmFound As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) blnWanted(f) AndAlso f.Visible AndAlso Is_Ready(f))
@@ -76,6 +78,7 @@ Module Ui
                 If frmFound Is Nothing Then Exit Sub
                 tmrWatch.Stop()
                 tmrWatch.Dispose()
+                lstWatchers.Remove(tmrWatch)
                 Try
                     act(frmFound)
                 Catch ex As Exception
@@ -99,6 +102,11 @@ Module Ui
         GetType(Form).GetMethod("OnActivated", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(frmForm, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>The user double-clicks the control.</summary>
+    Sub Double_Click(ctlX As Control)
+        GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ctlX, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>Clicks the message box's button that reads strButton.</summary>
     Sub Click_Button(frmBox As Form, strButton As String)
         Dim btnFound As Button = All_Controls(frmBox).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = strButton)
@@ -109,8 +117,13 @@ Module Ui
         Return ctlParent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All_Controls(c)))
     End Function
 
-    ''' <summary>Rethrows the first failure met inside a modal form, and forgets them all.</summary>
+    ''' <summary>Rethrows the first failure met inside a modal form, and forgets them and the forms still awaited.</summary>
     Sub Check()
+        ' A form awaited in vain must not be answered in a later test.
+        For Each tmrWatch In lstWatchers.ToArray()
+            tmrWatch.Dispose()
+        Next
+        lstWatchers.Clear()
         Dim arrFailures = lstFailures.ToArray()
         lstFailures.Clear()
         If arrFailures.Length > 0 Then Throw New Exception("Inside a modal form: " & arrFailures(0).Message, arrFailures(0))
