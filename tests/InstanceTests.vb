@@ -65,6 +65,40 @@ Public Class InstanceTests
     End Sub
 
     <Fact>
+    Public Sub Buscar_Instancias_Lists_The_Browser_Instance_And_Its_Name_Reaches_The_Stand_In()
+        Dim astrFound() As String = Nothing, strAfterCancel As String = "", strChosen As String = "", astrListed() As String = Nothing
+        Dim frmX As frmMenu = MenuTests.Start_Menu()
+        WhenShown(Of frmParametros)(
+            Sub(f)
+                f.txtSQLInstance.Text = "otra"
+                f.btnFindInstance.PerformClick()
+                f.btnSelectInstanceCancel.PerformClick()
+                strAfterCancel = f.txtSQLInstance.Text
+                f.btnFindInstance.PerformClick()
+                astrFound = f.lstInstance.Items.Cast(Of String)().ToArray()
+                f.lstInstance.SelectedIndex = 0
+                f.btnSelectInstanceOK.PerformClick()
+                strChosen = f.txtSQLInstance.Text
+                f.txtSQLUser.Text = "sa"
+                f.txtSQLPassword.Text = Password
+                f.btnTestConnect.PerformClick()
+                astrListed = f.lstInstance.Items.Cast(Of String)().ToArray()
+                f.btnSelectInstanceCancel.PerformClick()
+                WhenMessageBox("Yes")
+                f.btnExitPars.PerformClick()
+            End Sub)
+        frmX.tsbConfigurar.PerformClick()
+        Check()
+        Dim strInstance As String = Environment.MachineName.ToUpper & "\" & Environment.GetEnvironmentVariable("SQLSERVER_INSTANCE").ToUpper
+        Assert.Equal("otra", strAfterCancel)
+        ' Version 14.0.1000.169 is the base release of SQL Server 2017 in the program's list.
+        Assert.Equal({strInstance & Space(5) & "(2017)"}, astrFound)
+        Assert.Equal(strInstance, strChosen)
+        Assert.Equal({SampleDb}, astrListed)
+        MenuTests.Salir(frmX)
+    End Sub
+
+    <Fact>
     Public Sub Licence_Refresh_Shows_The_Guid_And_A_Wrong_Code_Writes_Nothing()
         Dim strInstance As String = "", strGuid As String = "", blnFound As Boolean = True, blnRed As Boolean, blnGreen As Boolean = True
         Dim frmX As frmMenu = MenuTests.Start_Menu(Pars())

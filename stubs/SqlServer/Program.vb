@@ -1,5 +1,5 @@
 ' Stand-in for SQL Server: listens for the program's SqlClient on TCP (MS-TDS) and hands each session's SQL
-' to PostgreSQL. Settings come from the environment that the start script sets (stubs/SqlServer/settings).
+' to PostgreSQL; answers as the SQL Server Browser on UDP. Settings come from the environment that the start script sets (stubs/SqlServer/settings).
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Threading
@@ -14,6 +14,9 @@ Module Program
     Sub Main()
         Dim intPort As Integer = CInt(Setting("SQLSERVER_TCP_PORT", "1433"))
         Dim strPgHost As String = Setting("SQLSERVER_PG_HOST", "/var/lib/reps-sqlserver")
+        Dim thrBrowser As New Thread(Sub() Browser.Run(CInt(Setting("SQLSERVER_BROWSER_PORT", "1434")), Setting("SQLSERVER_INSTANCE", "SQLEXPRESS"),
+                                                       Setting("SQLSERVER_VERSION", "14.0.1000.169"), intPort)) With {.IsBackground = True}
+        thrBrowser.Start()
         Dim tcpListener As New TcpListener(IPAddress.Any, intPort)
         tcpListener.Start()
         Console.WriteLine("SQL Server stand-in listening on TCP " & intPort.ToString)
