@@ -89,26 +89,18 @@ End Class
 
 Public Class Workbooks
     Private ReadOnly objApp As Application
-    Private ReadOnly lstBooks As New List(Of Workbook)
 
     Friend Sub New(objApplication As Application)
         objApp = objApplication
     End Sub
 
-    Public ReadOnly Property Count As Integer
-        Get
-            Return lstBooks.Count
-        End Get
-    End Property
-
     ''' <summary>A new workbook holds three sheets, as Excel's SheetsInNewWorkbook setting of old.</summary>
     Public Function Add(Optional Template As Object = Nothing) As Workbook
-        Dim xlBook As New Workbook(objApp, "Book" & (lstBooks.Count + 1).ToString)
+        Dim xlBook As New Workbook(objApp)
         For intSheet As Integer = 1 To 3
             xlBook.Worksheets.Add_Last("Sheet" & intSheet.ToString)
         Next
         xlBook.ActiveSheet = xlBook.Worksheets.Get_Sheet(1)
-        lstBooks.Add(xlBook)
         objApp.ActiveWorkbook = xlBook
         objApp.Show_Sheet()
         Return xlBook
@@ -117,13 +109,11 @@ End Class
 
 Public Class Workbook
     Friend ReadOnly Property Application As Application
-    Public ReadOnly Property Name As String
     Public ReadOnly Property Worksheets As Sheets
     Friend Property ActiveSheet As Worksheet
 
-    Friend Sub New(objApplication As Application, strName As String)
+    Friend Sub New(objApplication As Application)
         Application = objApplication
-        Name = strName
         Worksheets = New Sheets(Me)
     End Sub
 End Class
@@ -142,12 +132,9 @@ Public Class Sheets
         End Get
     End Property
 
-    ''' <summary>Index is the sheet's 1-based position or its name.</summary>
+    ''' <summary>Index is the sheet's 1-based position.</summary>
     Default Public ReadOnly Property Item(Index As Object) As Object
         Get
-            If TypeOf Index Is String Then
-                Return lstSheets.First(Function(s) String.Equals(s.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-            End If
             Return Get_Sheet(CInt(Index))
         End Get
     End Property

@@ -11,7 +11,14 @@ Module Browser
                                   ";IsClustered;No;Version;" & strVersion & ";tcp;" & intTcpPort.ToString & ";;"
         Dim abytData As Byte() = Encoding.ASCII.GetBytes(strAnswer)
         Dim abytAnswer As Byte() = New Byte() {5, CByte(abytData.Length And &HFF), CByte(abytData.Length >> 8)}.Concat(abytData).ToArray
-        Using udpServer As New UdpClient(New IPEndPoint(IPAddress.Any, intPort))
+        Dim udpServer As UdpClient
+        Try
+            udpServer = New UdpClient(New IPEndPoint(IPAddress.Any, intPort))
+        Catch ex As SocketException
+            Console.WriteLine("No SQL Server Browser: UDP " & intPort.ToString & " " & ex.Message)
+            Exit Sub
+        End Try
+        Using udpServer
             Do
                 Dim ipeFrom As New IPEndPoint(IPAddress.Any, 0)
                 Dim abytRequest As Byte() = udpServer.Receive(ipeFrom)

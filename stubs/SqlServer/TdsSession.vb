@@ -45,8 +45,9 @@ Public Class TdsSession
                         Send(New TokenWriter().Error_(50000, "The SQL Server stand-in does not take TDS packets of type " & bytType.ToString).Done(DoneError, 0).ToArray)
                 End Select
             Loop
-        Catch ex As IOException
-        Catch ex As SocketException
+        Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is SocketException
+        Catch ex As Exception
+            Console.WriteLine("Session ended: " & ex.ToString)
         Finally
             End_Session()
         End Try
@@ -135,6 +136,9 @@ Public Class TdsSession
         Catch ex As PostgresException When ex.SqlState = "28P01" OrElse ex.SqlState = "28000"
             intError = 18456
             strError = "Login failed for user '" & strUser & "'."
+        Catch ex As Exception
+            intError = 50000
+            strError = ex.Message
         End Try
         Dim twReply As New TokenWriter
         If strError IsNot Nothing Then
@@ -252,7 +256,7 @@ Public Class TdsSession
         Catch ex As PostgresException
             twReply.Error_(If(ex.SqlState = "42P01", 208, 50000), ex.MessageText)
             twReply.Done(DoneError, 0)
-        Catch ex As NpgsqlException
+        Catch ex As Exception
             twReply.Error_(50000, ex.Message)
             twReply.Done(DoneError, 0)
         End Try
