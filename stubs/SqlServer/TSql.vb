@@ -26,8 +26,7 @@ Public Class TSql
                 Return ChrW(1) & (lstKept.Count - 1).ToString & ChrW(2)
             End Function)
         strCode = Translate_Code(strCode, objResult, blnIsDatabase)
-        Dim sbOut As New StringBuilder(Regex.Replace(strCode, ChrW(1) & "(\d+)" & ChrW(2), Function(m) lstKept(CInt(m.Groups(1).Value))))
-        Dim strOut As String = sbOut.ToString.Trim.TrimEnd(";"c)
+        Dim strOut As String = Regex.Replace(strCode, ChrW(1) & "(\d+)" & ChrW(2), Function(m) lstKept(CInt(m.Groups(1).Value))).Trim.TrimEnd(";"c)
         ' SELECT TOP n ... becomes SELECT ... LIMIT n.
         Dim mtTop As Match = Regex.Match(strOut, "^\s*SELECT\s+TOP\s*\(?\s*(\d+)\s*\)?\s+", RegexOptions.IgnoreCase)
         If mtTop.Success Then strOut = "SELECT " & strOut.Substring(mtTop.Length) & " LIMIT " & mtTop.Groups(1).Value
