@@ -3,17 +3,17 @@ Imports System.Text.RegularExpressions
 
 Public Class TSql
 
-    ''' <summary>The PostgreSQL text, and the database that its three-part names point at ("" for the session's own).</summary>
+    ''' <summary>The PostgreSQL text, and the database (its stored name) that its three-part names point at ("" for the session's own).</summary>
     Public Property Sql As String
     Public Property Database As String = ""
     ''' <summary>The ## tables that the statement creates, to be dropped when the session ends.</summary>
     Public Property NewGlobalTemps As New List(Of String)
 
     ''' <summary>
-    ''' Translates strSql; blnIsDatabase tells which names are databases, for three-part names such as
+    ''' Translates strSql; strFindDatabase gives a database's stored name, or Nothing for a name that is no database, for three-part names such as
     ''' msdb.dbo.x and msdb.INFORMATION_SCHEMA.TABLES. Text inside string literals is left alone.
     ''' </summary>
-    Public Shared Function Translate(strSql As String, blnIsDatabase As Func(Of String, Boolean)) As TSql
+    Public Shared Function Translate(strSql As String, strFindDatabase As Func(Of String, String)) As TSql
         Dim objResult As New TSql
         Dim lstKept As New List(Of String)
         ' Literals ('..' or N'..') and quoted names ([..], "..") are set aside while the code around them is translated.
@@ -25,7 +25,7 @@ Public Class TSql
                 lstKept.Add(strPart)
                 Return ChrW(1) & (lstKept.Count - 1).ToString & ChrW(2)
             End Function)
-        strCode = Translate_Code(strCode, objResult, blnIsDatabase)
+        strCode = Translate_Code(strCode, objResult, strFindDatabase)
         Dim strOut As String = Regex.Replace(strCode, ChrW(1) & "(\d+)" & ChrW(2), Function(m) lstKept(CInt(m.Groups(1).Value))).Trim.TrimEnd(";"c)
         ' SELECT TOP n ... becomes SELECT ... LIMIT n.
         Dim mtTop As Match = Regex.Match(strOut, "^\s*SELECT\s+TOP\s*\(?\s*(\d+)\s*\)?\s+", RegexOptions.IgnoreCase)
@@ -34,12 +34,13 @@ Public Class TSql
         Return objResult
     End Function
 
-    Private Shared Function Translate_Code(strCode As String, objResult As TSql, blnIsDatabase As Func(Of String, Boolean)) As String
+    Private Shared Function Translate_Code(strCode As String, objResult As TSql, strFindDatabase As Func(Of String, String)) As String
         ' Three-part names: the database goes to the session, which runs the statement there.
         strCode = Regex.Replace(strCode, "\b([A-Za-z_]\w*)\s*\.\s*([A-Za-z_]\w*)\s*\.\s*([A-Za-z_]\w*)\b",
             Function(m)
-                If Not blnIsDatabase(m.Groups(1).Value) Then Return m.Value
-                objResult.Database = m.Groups(1).Value
+                Dim strFound As String = strFindDatabase(m.Groups(1).Value)
+                If strFound Is Nothing Then Return m.Value
+                objResult.Database = strFound
                 Return m.Groups(2).Value & "." & m.Groups(3).Value
             End Function)
         strCode = Regex.Replace(strCode, "\bINFORMATION_SCHEMA\s*\.\s*(\w+)", Function(m) "sys.information_schema_" & m.Groups(1).Value.ToLowerInvariant, RegexOptions.IgnoreCase)

@@ -201,10 +201,6 @@ Public Class TdsSession
         End Try
     End Function
 
-    Private Function Is_Database(strName As String) As Boolean
-        Return Find_Database(strName, Connection(strDatabase)) IsNot Nothing
-    End Function
-
     ''' <summary>sp_reset_connection: back to the login's database, with no # tables left.</summary>
     Private Sub Reset_Session()
         For Each cnnPg In dicConnections.Values
@@ -264,8 +260,8 @@ Public Class TdsSession
     End Sub
 
     Private Sub Run_Sql(strSql As String, twReply As TokenWriter)
-        Dim objSql As TSql = TSql.Translate(strSql, AddressOf Is_Database)
-        Dim strDb As String = If(objSql.Database.Length > 0, Find_Database(objSql.Database, Connection(strDatabase)), strDatabase)
+        Dim objSql As TSql = TSql.Translate(strSql, Function(strName) Find_Database(strName, Connection(strDatabase)))
+        Dim strDb As String = If(objSql.Database.Length > 0, objSql.Database, strDatabase)
         Using cmdX As New NpgsqlCommand(objSql.Sql, Connection(strDb))
             Using rdrX As NpgsqlDataReader = cmdX.ExecuteReader()
                 Do
