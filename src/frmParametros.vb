@@ -127,7 +127,7 @@ Public Class frmParametros
 
             strServerName = row(0).ToString
             strInstanceName = row(1).ToString
-            If strServerName.Length > 0 AndAlso strInstanceName.Length > 0 Then
+            If strServerName.Length > 0 Then
 
                 strMinorVersion = row(3).ToString
                 ' An empty version becomes "****" because InStr with an empty search string
@@ -169,7 +169,7 @@ Public Class frmParametros
 
                 ' The " (name SPn)" suffix is later cut at the first "(", so an instance name
                 ' containing "(" would be truncated.
-                lstInstance.Items.Add((strServerName & "\" & strInstanceName).ToUpper & strNameName)
+                lstInstance.Items.Add((strServerName & If(strInstanceName.Length > 0, "\" & strInstanceName, "")).ToUpper & strNameName)
 
             End If
 

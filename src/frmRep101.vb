@@ -1114,8 +1114,9 @@ FinReporte:
         strSQLQuery = "SELECT T1.*,ISNULL(T2.CIDCONCEPTODOCUMENTO,0) AS IdDocConcepOri" & _
             ",ISNULL(T2.CFOLIO,0) AS FolioOri,ISNULL(T2.CSERIEDOCUMENTO,'') AS SerieOri" & _
             " INTO #Temp_Docs09" & _
-            " FROM #Temp_Docs08 AS T1 LEFT OUTER JOIN dbo.admDocumentos AS T2" & _
-            " ON (T1.IdDocOri=T2.CIDDOCUMENTO)"
+            " FROM #Temp_Docs08 AS T1 LEFT OUTER JOIN dbo.admMovimientos AS T3 ON (T1.IdDocOri=T3.CIDMOVIMIENTO)" & _
+            " LEFT OUTER JOIN dbo.admDocumentos AS T2" & _
+            " ON (T3.CIDDOCUMENTO=T2.CIDDOCUMENTO)"
 
         Call Do_Execute_NonQuery_ConnX(strSQLQuery, 0, False, "", Nothing)
 

@@ -200,7 +200,7 @@ Module mdlGenerales
         If System.IO.File.Exists(strFileName) Then
             Dim fsLogo As New System.IO.FileStream(strFileName, System.IO.FileMode.Open)
             Try
-                pbxControl.Image = Image.FromStream(fsLogo)
+                pbxControl.Image = New Bitmap(Image.FromStream(fsLogo))
             Catch ex As Exception
                 Dim strMsg As String
                 If Not IsNothing(frmParent) Then
@@ -710,6 +710,7 @@ Module mdlGenerales
         Dim intImpte As Integer, intCen As Integer, intDec As Integer
         intCents = Val(strCadAux.Substring(strCadAux.Length - 2, 2))
         dcmImpte = Int(dcmImpte)
+        Dim dcmMillones As Decimal = Int(dcmImpte / 1000000)
         strCadAux = "/ UN/ DOS/ TRES/ CUATRO/ CINCO/ SEIS/ SIETE/ OCHO/ NUEVE/ DIEZ/ONCE/DOCE/TRECE/CATORCE/QUINCE"
         astrUnid = strCadAux.Split("/")
         strCadAux = "/ DIEZ/ VEINTE/ TREINTA/ CUARENTA/ CINCUENTA/ SESENTA/ SETENTA/ OCHENTA/ NOVENTA"
@@ -723,9 +724,10 @@ Module mdlGenerales
         lngBase = 1000000000
         blnMil = False
         ' Works in three-digit groups from thousands of millions down. blnMil alternates starting
-        ' True, so the 10^9 and 10^3 groups get " MIL" and the 10^6 group gets " MILLON" or "
-        ' MILLONES". The loop ends as soon as the remaining amount is zero.
-        Do While dcmImpte > System.Decimal.Zero
+        ' True, so the 10^9 and 10^3 groups get " MIL", and after the 10^6 group comes " MILLON" or
+        ' " MILLONES" for all the millions, even when that group is zero. The loop ends as soon as
+        ' the remaining amount is zero, but not before the 10^6 group.
+        Do While dcmImpte > System.Decimal.Zero OrElse lngBase = 1000000
             blnMil = Not (blnMil)
             intImpte = Convert.ToInt32(Int(dcmImpte / lngBase))
             intCen = intImpte
@@ -749,7 +751,7 @@ Module mdlGenerales
                 End If
                 Num_To_Letra &= If(blnMil, " MIL", "")
             End If
-            Num_To_Letra &= If(lngBase = 1000000 AndAlso intImpte > 0, " MILLON" & If(intImpte > 1, "ES", ""), "")
+            Num_To_Letra &= If(lngBase = 1000000 AndAlso dcmMillones > 0, " MILLON" & If(dcmMillones > 1, "ES", ""), "")
             dcmImpte -= intImpte * lngBase
             lngBase /= 1000
         Loop

@@ -118,6 +118,7 @@ Public Class ReportTests
         Assert.Equal({"102", "0", "0", "*CANCELADO*"}, {cell(8, 2), cell(8, 6), cell(8, 10), cell(8, 20)})
         Assert.Equal({"  Total FAC_Factura Contado", "=SUM(F7:F8)", "=SUM(L7:L8)"}, {cell(9, 2), cell(9, 6), cell(9, 12)})
         Assert.Equal("  FCR_Factura Credito", cell(11, 2))
+        ' Its movement was copied from the order's movement, so its origin is the order P:55.
         Assert.Equal({"7", "2000", "-100", "1900", "1500", "=H12-K12", "P:55", " PRY1_Proyecto Uno"},
                      {cell(12, 2), cell(12, 6), cell(12, 7), cell(12, 8), cell(12, 11), cell(12, 12), cell(12, 15), cell(12, 17)})
         Assert.Equal({"  Total FCR_Factura Credito", "=SUM(J12:J12)"}, {cell(13, 2), cell(13, 10)})
