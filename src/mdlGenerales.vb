@@ -472,9 +472,9 @@ Module mdlGenerales
     '/* Pone como Centrado Headers,Centrados y Custom en Cada Celda de un range -------------------------------------------------------
     Public Sub Set_Center_In_Cells(intRow As Integer, intCol1 As Integer, intCol2 As Integer)
         Dim strCeldaI As String : strCeldaI = Get_Celda(intRow, intCol1)
-        Dim strcampolI As String : strcampolI = Get_Celda(intRow, intCol2)
+        Dim strCeldaF As String : strCeldaF = Get_Celda(intRow, intCol2)
         ' Centers across the range without merging cells.
-        xlSheet.Range(strCeldaI & ":" & strcampolI).Select() : objExcel.Selection.HorizontalAlignment = Excel.XlHAlign.xlHAlignCenterAcrossSelection
+        xlSheet.Range(strCeldaI & ":" & strCeldaF).Select() : objExcel.Selection.HorizontalAlignment = Excel.XlHAlign.xlHAlignCenterAcrossSelection
     End Sub
     '/* Pone Headers Sobrecargados a ColorYellow en Rows Especificados -------------------------------------------------------------------
     Public Sub Set_Header_Yellow(intRow As Integer, intTopCols As Integer, Optional blnAutoFit As Boolean = True, Optional intColIni As Integer = 1)
@@ -626,7 +626,7 @@ Module mdlGenerales
         cnnX_SQL = If(cnnX_SQL IsNot Nothing, cnnX_SQL, cnnSQLConnection1)
         ' Module-level command, replaced on every call.
         cmdSQLCommandExecNOQ = cnnX_SQL.CreateCommand()
-        cmdSQLCommandExecNOQ.CommandText = strQuerySQL : cmdSQLCommandExecNOQ.CommandTimeout = intSQLServerTimeout.ToString
+        cmdSQLCommandExecNOQ.CommandText = strQuerySQL : cmdSQLCommandExecNOQ.CommandTimeout = intSQLServerTimeout
         If blnErr Then
             blnErr = False
             Try
@@ -644,7 +644,7 @@ Module mdlGenerales
         Dim cmdX_SQL As SqlCommand, objX As Object = Nothing
         cnnX_SQL = If(cnnX_SQL IsNot Nothing, cnnX_SQL, cnnSQLConnection1)
         cmdX_SQL = cnnX_SQL.CreateCommand()
-        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout.ToString
+        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout
         If blnErr Then
             blnErr = False
             Try
@@ -668,7 +668,7 @@ Module mdlGenerales
         Dim cmdX_SQL As SqlCommand, objX As Object = Nothing
         cnnX_SQL = If(cnnX_SQL IsNot Nothing, cnnX_SQL, cnnSQLConnection1)
         cmdX_SQL = cnnX_SQL.CreateCommand()
-        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout.ToString
+        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout
         objX = cmdX_SQL.ExecuteScalar
         dcmScalarValue = If(objX Is Nothing, 0, Convert.ToDecimal(objX))
     End Sub
@@ -680,7 +680,7 @@ Module mdlGenerales
         Dim cmdX_SQL As SqlCommand, objX As Object = Nothing
         cnnX_SQL = If(cnnX_SQL IsNot Nothing, cnnX_SQL, cnnSQLConnection1)
         cmdX_SQL = cnnX_SQL.CreateCommand()
-        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout.ToString
+        cmdX_SQL.CommandText = strQuerySQL : cmdX_SQL.CommandTimeout = intSQLServerTimeout
         objX = cmdX_SQL.ExecuteScalar
         dtmScalarValue = If(objX Is Nothing, System.DateTime.MinValue, Convert.ToDateTime(objX))
     End Sub
@@ -690,7 +690,7 @@ Module mdlGenerales
         Dim cmdX_SQL As SqlCommand
         cnnX_SQL = If(cnnX_SQL IsNot Nothing, cnnX_SQL, cnnSQLConnection1)
         cmdX_SQL = New SqlCommand(strQuerySQL, cnnX_SQL)
-        cmdX_SQL.CommandTimeout = intSQLServerTimeout.ToString
+        cmdX_SQL.CommandTimeout = intSQLServerTimeout
         Return (cmdX_SQL.ExecuteReader())
     End Function
     '/* Rutina para conversion de Numeros a Cadena con Formato ----------------------------------------------------------------------
