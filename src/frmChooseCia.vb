@@ -107,14 +107,14 @@ Public Class frmChooseCia
                 End Try
 
                 If blnDataBaseFound Then
-                    Dim intNum_rows As Integer
+                    Dim intNumRows As Integer
                     Dim strField As String
 
-                    Call Do_Execute_Scalar_Int_Str_ConnX(strQuery1, intNum_rows, "", False, True, "", False, Nothing)
+                    Call Do_Execute_Scalar_Int_Str_ConnX(strQuery1, intNumRows, "", False, True, "", False, Nothing)
 
                     ' Only databases where all four table names appear, in exactly four rows,
                     ' count as companies.
-                    If intNum_rows = 4 Then
+                    If intNumRows = 4 Then
                         ' lstEmpresas2 (hidden, database names) and lstEmpresas (shown, company
                         ' names) are always added in pairs. The same index in both lists refers to
                         ' the same company.
@@ -139,20 +139,20 @@ Public Class frmChooseCia
     End Sub
 
     Private Sub lstEmpresas_DoubleClick(sender As Object, e As EventArgs) Handles lstEmpresas.DoubleClick
-        Dim l_int_First As Integer = lstEmpresas.SelectedIndex
-        Dim l_bln_Error As Boolean
+        Dim intSelIndex As Integer = lstEmpresas.SelectedIndex
+        Dim blnError As Boolean
         Dim strMsg As String
 
-        If l_int_First < 0 Then
+        If intSelIndex < 0 Then
             Exit Sub
         End If
 
-        Dim strNameDatabase As String = lstEmpresas2.Items(l_int_First).ToString()
+        Dim strNameDatabase As String = lstEmpresas2.Items(intSelIndex).ToString()
 
-        strMsg = "Abriendo Empresa: " & lstEmpresas.Items(l_int_First).ToString()
+        strMsg = "Abriendo Empresa: " & lstEmpresas.Items(intSelIndex).ToString()
         Call Show_In_Process_ChooseCia(True, strMsg)
 
-        l_bln_Error = False
+        blnError = False
 
         Try
             cnnSQLConnection1.ChangeDatabase(strNameDatabase)
@@ -161,18 +161,18 @@ Public Class frmChooseCia
             strMsg = Space(5) & "ERROR al Intentar Abrir la Empresa" & vbCrLf & vbCrLf &
                      Space(10) & strNameDatabase & vbCrLf & vbCrLf &
                      Space(10) & ex.Message
-            l_bln_Error = True
+            blnError = True
         End Try
 
         Call Show_In_Process_ChooseCia(False)
 
-        If l_bln_Error Then
+        If blnError Then
             Call Enable_Disable_For_Errors_ChooseCia(False)
             Call Show_Msg_Or_Error(Me, strMsg, "", True)
             Call Enable_Disable_For_Errors_ChooseCia(True)
         Else
             strChosenCia = strNameDatabase
-            strNameChosenCia = lstEmpresas.Items(l_int_First).ToString()
+            strNameChosenCia = lstEmpresas.Items(intSelIndex).ToString()
             Call Save_Def_Cia()
             btnExitCia.PerformClick()
         End If
@@ -214,7 +214,7 @@ Public Class frmChooseCia
 
         cnnSQLConnection1 = New SqlConnection(strConnect)
 
-        Dim l_bln_Error As Boolean = False
+        Dim blnError As Boolean = False
 
         strMsg = ""
         cnnSQLConnection2 = New SqlConnection(strConnect)
@@ -225,15 +225,15 @@ Public Class frmChooseCia
             strMsg = Space(5) & "ERROR Al Intentar Conexión con Instancia" & vbCrLf & vbCrLf &
                      Space(10) & strSQLInstanceName & vbCrLf & vbCrLf &
                      Space(10) & ex.Message
-            l_bln_Error = True
+            blnError = True
         End Try
 
         ' Connected only if both connections opened.
-        blnConectadoSQL = If(l_bln_Error, False, True)
+        blnConectadoSQL = Not blnError
 
         Call Show_In_Process_ChooseCia(False)
 
-        If l_bln_Error Then
+        If blnError Then
             Call Enable_Disable_For_Errors_ChooseCia(False)
             Call Show_Msg_Or_Error(Me, strMsg, "", True)
             Call Enable_Disable_For_Errors_ChooseCia(True)
