@@ -18,7 +18,7 @@ Public Class frmRep101
             astrDoctos() As String,
             strGUID_Series As String
 
-    Private Sub frmRep01_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmRep101_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         blnExitButton = False
 
@@ -26,7 +26,7 @@ Public Class frmRep101
 
     End Sub
 
-    Private Sub frmRep01_Activated(sender As Object, e As EventArgs) Handles Me.Activated
+    Private Sub frmRep101_Activated(sender As Object, e As EventArgs) Handles Me.Activated
 
         Dim dtmWrk As System.DateTime
 
@@ -67,7 +67,7 @@ Public Class frmRep101
 
     End Sub
 
-    Private Sub frmRep01_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmRep101_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         ' On a user close only the exit button closes the form; the title-bar close is ignored.
         ' Esc goes through that same button because it is the CancelButton.
@@ -76,7 +76,7 @@ Public Class frmRep101
         End If
     End Sub
 
-    Private Sub btnExitRep01_Click(sender As Object, e As EventArgs) Handles btnExitRep101.Click
+    Private Sub btnExitRep101_Click(sender As Object, e As EventArgs) Handles btnExitRep101.Click
 
         ' Defaults are written only if the model or a check changed since loading.
         If blnItemChanged Then
@@ -1359,11 +1359,11 @@ FinReporte:
     Private Sub Save_Defaults()
 
         Dim intAuxI As Integer, intAuxF As Integer, intPos1 As Integer,
-            strCadeWrk As String, aintResults() As String, strCodCia As String,
+            strCadeWrk As String, astrResults() As String, strCodCia As String,
             strWrk1 As String, strCadeSaveDefaults As String, i32Lenx As Integer
 
         ' Slot 0 is unused; kept lines start at index 1.
-        ReDim aintResults(0)
+        ReDim astrResults(0)
 
         ' The company code is upper-cased so the same company matches whatever its case.
         strCodCia = "//" & strChosenCia.ToUpper & "//"
@@ -1388,11 +1388,11 @@ FinReporte:
                     ' the new line.
                     If Not intPos1 = 1 Then
 
-                        intPos1 = UBound(aintResults) + 1
+                        intPos1 = UBound(astrResults) + 1
 
-                        ReDim Preserve aintResults(intPos1)
+                        ReDim Preserve astrResults(intPos1)
 
-                        aintResults(intPos1) = strWrk1
+                        astrResults(intPos1) = strWrk1
 
                     End If
 
@@ -1435,11 +1435,11 @@ FinReporte:
 
             myWriter.WriteLine(strCadeSaveDefaults)
 
-            intAuxF = UBound(aintResults)
+            intAuxF = UBound(astrResults)
 
             For intAuxI = 1 To intAuxF
 
-                strWrk1 = De_Codifi(aintResults(intAuxI), False)
+                strWrk1 = De_Codifi(astrResults(intAuxI), False)
                 myWriter.WriteLine(strWrk1)
 
             Next
