@@ -100,8 +100,8 @@ Public Class frmParametros
 
         Show_In_Process_Parametros(True, "Buscando Instancias SQL SERVER")
 
-        Dim intPos, intMaxRows, intMaxNames, intPosVersion As Integer
-        Dim strServerName, strInstanceName, strVersion, strPathAux, strMinorVersion As String
+        Dim intPos, intMaxRows, intPosParen As Integer
+        Dim strServerName, strInstanceName, strTypedInstance, strListaAux, strMinorVersion As String
         ' Each entry reads "name_build/sp/build/sp/.../" and ends with "\". A blank SP marks the
         ' base release. Every entry needs its "_" and its trailing "\". The parser below takes
         ' Substring(0, pos - 1), so a missing separator makes pos 0 and throws. The "????" entry
@@ -115,7 +115,7 @@ Public Class frmParametros
                                                 "2005_9.00.1399.06/ /9.00.2047.00/1/9.00.3042.00/2/9.00.4035.00/3/9.00.5000.00/4/" & "\" &
                                                 "2000_8.00.0194/ /8.00.0384.00/1/8.00.0532.00/2/8.00.0760.00/3/8.00.2039.00/4/" & "\" &
                                                 "????_/ /" & "\"
-        Dim strPathName, strNameName, strMinorName, strNameVersion As String
+        Dim strEntry, strReleaseName, strServicePack As String
 
         ' Get the data sources.
         Dim instance As SqlDataSourceEnumerator = SqlDataSourceEnumerator.Instance
@@ -134,42 +134,42 @@ Public Class frmParametros
                 ' returns 1 and would match the first entry.
                 strMinorVersion = If(strMinorVersion.Length = 0, "****", strMinorVersion)
 
-                strPathAux = strListaNombreVersiones
-                strNameName = ""
-                strNameVersion = ""
-                Do While strPathAux.Length > 0
-                    intPos = InStr(strPathAux, "\")
-                    strPathName = strPathAux.Substring(0, intPos - 1)
-                    strPathAux = strPathAux.Substring(intPos)
+                strListaAux = strListaNombreVersiones
+                strReleaseName = ""
+                strServicePack = ""
+                Do While strListaAux.Length > 0
+                    intPos = InStr(strListaAux, "\")
+                    strEntry = strListaAux.Substring(0, intPos - 1)
+                    strListaAux = strListaAux.Substring(intPos)
 
-                    intPos = InStr(strPathName, "_")
-                    strNameName = strPathName.Substring(0, intPos - 1)
-                    strPathName = strPathName.Substring(intPos)
+                    intPos = InStr(strEntry, "_")
+                    strReleaseName = strEntry.Substring(0, intPos - 1)
+                    strEntry = strEntry.Substring(intPos)
 
                     ' This is a substring search. Entries are tried in list order, and the first
                     ' one containing the reported version wins. For "13.0.4001.0" the 2016 entry
                     ' matches, the character after the next "/" is "1", and the label becomes
                     ' "(2016 SP1)". A match on the base build gives " ", which trims to empty, so
                     ' no SP is shown.
-                    intPos = InStr(strPathName, strMinorVersion)
+                    intPos = InStr(strEntry, strMinorVersion)
                     If intPos > 0 Then
-                        strPathName = strPathName.Substring(intPos - 1)
-                        intPos = InStr(strPathName, "/")
+                        strEntry = strEntry.Substring(intPos - 1)
+                        intPos = InStr(strEntry, "/")
                         If intPos > 0 Then
-                            strNameVersion = Trim(strPathName.Substring(intPos, 1))
-                            strPathAux = ""
+                            strServicePack = Trim(strEntry.Substring(intPos, 1))
+                            strListaAux = ""
                         End If
                     End If
 
                 Loop
 
                 ' Only the "????" fallback gets the raw version appended, as "(????_<version>)".
-                strNameName += If(strNameName = "????", "_" & strMinorVersion, "")
-                strNameName = Space(5) & "(" & strNameName & If(strNameVersion.Length > 0, " SP" & strNameVersion, "") & ")"
+                strReleaseName += If(strReleaseName = "????", "_" & strMinorVersion, "")
+                strReleaseName = Space(5) & "(" & strReleaseName & If(strServicePack.Length > 0, " SP" & strServicePack, "") & ")"
 
                 ' The " (name SPn)" suffix is later cut at the first "(", so an instance name
                 ' containing "(" would be truncated.
-                lstInstance.Items.Add((strServerName & If(strInstanceName.Length > 0, "\" & strInstanceName, "")).ToUpper & strNameName)
+                lstInstance.Items.Add((strServerName & If(strInstanceName.Length > 0, "\" & strInstanceName, "")).ToUpper & strReleaseName)
 
             End If
 
@@ -188,14 +188,14 @@ Public Class frmParametros
 
         lstInstance.SelectedIndex = -1
         intMaxRows = lstInstance.Items.Count
-        strVersion = (txtSQLInstance.Text.Trim).ToUpper
+        strTypedInstance = (txtSQLInstance.Text.Trim).ToUpper
         For intPos = 1 To intMaxRows
-            strPathName = CStr(lstInstance.Items.Item(intPos - 1))
-            intMaxNames = InStr(strPathName, "(")
-            If intMaxNames > 0 Then
-                strPathName = strPathName.Substring(0, intMaxNames - 1).Trim
+            strEntry = CStr(lstInstance.Items.Item(intPos - 1))
+            intPosParen = InStr(strEntry, "(")
+            If intPosParen > 0 Then
+                strEntry = strEntry.Substring(0, intPosParen - 1).Trim
             End If
-            If strPathName = strVersion Then
+            If strEntry = strTypedInstance Then
                 lstInstance.SelectedIndex = intPos - 1
                 ' Setting the loop variable to its upper bound ends the For after this pass.
                 intPos = intMaxRows
@@ -667,7 +667,6 @@ Public Class frmParametros
 
         Dim intIdx, intMaxIdx As Integer
         Dim blnEmpty As Boolean = False
-        Dim strNameII As String
         Dim strNameAll As String = ""
         Dim strValueX As String = ""
         ' With blnCheckEmpty False the loop runs zero times and nothing is validated.
