@@ -2,8 +2,9 @@ Imports System.Data.SqlClient
 Imports System.Reflection
 
 ''' <summary>
-''' J1, J3, J5, J7 on the SQL Server stand-in (stubs/SqlServer, started by tests/run, whose settings it
-''' exports): connection test, licence lookup, the start's licence check, the company list and its opening.
+''' The menu, settings and company chooser on the SQL Server stand-in (stubs/SqlServer, started by tests/run,
+''' whose settings it exports): connection test, licence lookup, the start's licence check, the company list
+''' and its opening.
 ''' </summary>
 <Collection("Forms")>
 Public Class InstanceTests

@@ -1,4 +1,4 @@
-''' <summary>J1 main menu, J2 settings, J6 logo, J10 about: through frmMenu as the program starts it.</summary>
+''' <summary>The main menu, settings, logo and about: through frmMenu as the program starts it.</summary>
 <Collection("Forms")>
 Public Class MenuTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' J8 report list and J9 report 101 on the stand-in's sample company, begun behind the licence (the test
+''' The report list and report 101 on the stand-in's sample company, begun behind the licence (the test
 ''' sets the licensed state and the report bits), with the sheet read from the Excel stand-in's window.
 ''' </summary>
 <Collection("Forms")>

@@ -1,6 +1,6 @@
 Imports Microsoft.Office.Interop
 
-''' <summary>J12: the shared routines of mdlGenerales that no form calls, and the Excel helpers on a stand-in sheet.</summary>
+''' <summary>The shared routines of mdlGenerales that no form calls, and the Excel helpers on a stand-in sheet.</summary>
 <Collection("Forms")>
 Public Class RoutinesTests
 
