@@ -97,8 +97,8 @@ Public Class frmMenu
     End Sub
     Private Sub Enable_Disable_Menu(blnOnOff As Boolean)
         ' OfType skips the separators.
-        For Each tsiDummy As ToolStripButton In tlsMenu.Items.OfType(Of ToolStripButton)()
-            tsiDummy.Enabled = blnOnOff
+        For Each tsbButton As ToolStripButton In tlsMenu.Items.OfType(Of ToolStripButton)()
+            tsbButton.Enabled = blnOnOff
         Next
     End Sub
 
